@@ -612,8 +612,8 @@ Public Class fclsStartForm1
                 ' "/" is floating division, and the result is rounded back into the Integer. A raw
                 ' value of 128 gives 250.98, stored as 251 and printed as "2.51V". A raw 255
                 ' prints "5V".
-                txtOutput.Text = txtOutput.Text & "-- ANALOGIN -- Analog In = " & iAnalogIn / 100 & "V" & vbCrLf
             End If
+            txtOutput.Text = txtOutput.Text & "-- ANALOGIN -- Analog In = " & iAnalogIn / 100 & "V" & vbCrLf
         End If
         Me.Refresh()
     End Sub
