@@ -384,15 +384,15 @@ Public Class fclsStartForm1
         Dim iRelayPulseSetCmd As Integer
         Dim iRelayPulseSetVal As Integer
 
-        iRelayPulseSetVal = (25)
-        iRelayPulseSetCmd = (1)
+        iRelayPulseSetVal = 25
+        iRelayPulseSetCmd = 1
         wdStatus = WD_GetSetNvRelayPulse(wdHandle, iRelayPulseSetCmd, iRelayPulseSetVal, iRelayPulseTime)
         If wdStatus = 0 Then
             ' By the units in the message, 25 tics correspond to 25 x 50 ms = 1.25 s.
             txtOutput.Text = txtOutput.Text & "-- RELAY PLS -- Pulse time = " & iRelayPulseTime & " (50mS) Tics" & vbCrLf
         End If
-        iRelayPulseSetVal = (0)
-        iRelayPulseSetCmd = (1)
+        iRelayPulseSetVal = 0
+        iRelayPulseSetCmd = 1
         WD_GetSetNvRelayPulse(wdHandle, iRelayPulseSetCmd, iRelayPulseSetVal, iRelayPulseTime)
         Me.Refresh()
     End Sub
@@ -448,7 +448,7 @@ Public Class fclsStartForm1
         For i = 0 To 7
             ' This fills the code with the ASCII digits "0" to "7", bytes &H30 to &H37, so a
             ' matching read-back prints 0x30 to 0x37.
-            iSetCode(i) = i + CType(AscW("0"c), Byte)
+            iSetCode(i) = i + AscW("0"c)
         Next
 
         iGSNvCmd = 1
@@ -631,7 +631,7 @@ Public Class fclsStartForm1
         wdStatus = WD_GetSetPciDigitalInOut(wdHandle, iPciGSMask, iPciGSData, iPciGSCmd)	' Do a READ
         If wdStatus = 0 Then
             txtOutput.Text = txtOutput.Text & "-- DIG OUT  --  Prior Digital Out = 0x" & _
-                            Hex((iPciGSData And 15)) & vbCrLf
+                            Hex(iPciGSData And 15) & vbCrLf
             txtOutput.Text = txtOutput.Text & "-- DIG IN   -- Current Digital In = 0x" & _
                             Hex((iPciGSData And 240) >> 4) & vbCrLf
         End If
@@ -642,7 +642,7 @@ Public Class fclsStartForm1
         wdStatus = WD_GetSetPciDigitalInOut(wdHandle, iPciGSMask, iPciGSData, iPciGSCmd)
         If wdStatus = 0 Then
             txtOutput.Text = txtOutput.Text & "-- DIG OUT  --  Current Digital Out = 0x" & _
-                            Hex((iPciGSData And 15)) & vbCrLf
+                            Hex(iPciGSData And 15) & vbCrLf
         End If
         Me.Refresh()
     End Sub
